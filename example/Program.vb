@@ -18,11 +18,12 @@ Module Program
         Console.WriteLine("Folder:      " & f.CnvFNFolderName(sFile))
         Console.WriteLine("Full path:   " & f.CnvFNFullPathName(sFile))
         Console.WriteLine("Drive:       " & f.CnvFNDriveName(sFile))
-        Console.WriteLine("Is file:     " & f.ChkFNFile(sFile))
+        Dim bFile As Boolean = f.ChkFNFile(sFile)
+        Console.WriteLine("Is file:     " & bFile)
         Console.WriteLine("Is folder:   " & f.ChkFNFolder(sFile))
 
         ' GetFI* raise an error for a missing file, so ChkFNFile is asked first.
-        If Not f.ChkFNFile(sFile) Then
+        If Not bFile Then
             Console.WriteLine("The file does not exist: " & sFile)
             Return
         End If
